@@ -131,6 +131,9 @@ Public Class LiquidChromeXP
         Me.DrawVGradient(New PathGradientBrush(EvolvePath) With {.SurroundColors = New Color() {Color.FromArgb(5, 255, 255, 255)}, .CenterColor = Color.FromArgb(80, 255, 255, 255), .FocusScales = New PointF(0.7, 0.25)}, 1, New Rectangle(6, BaseRect.Height / 2 - 10, BaseRect.Width - 2, BaseRect.Height - 6), b)
     End Sub
     Public Sub DrawTheme(ByVal e As PaintEventArgs, ByVal state As States, ByVal textfx As Boolean)
+        ' The background is opaque, so it goes first: the hover wash, the top glow and then the
+        ' translucent white Shine, Evolve and Gloss all lie over it.
+        DrawBackground(e, state)
         If state = States.Hover Then
             If DontAnimate = False Then
                 Do Until DontAnimate = True
@@ -153,9 +156,6 @@ Public Class LiquidChromeXP
         End If
 
         DrawTopglow(e, state)
-        ' Shine, Evolve and Gloss are translucent white, so they must come after this opaque fill
-        ' to show.
-        DrawBackground(e, state)
         DrawShine(e)
         DrawEvolve(e)
         DrawGloss(e)

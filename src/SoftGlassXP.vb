@@ -371,6 +371,7 @@ Public Class SoftGlassXP
         DrawBackground(e, state)
         DrawGlow(e)
         DrawInnerBorder(e, state)
+        If TextFx Then DrawTextfx(e)
     End Sub
 
     Public Sub DrawText(ByVal e As PaintEventArgs, ByVal s As States, ByVal text As String, ByVal font As Font, ByVal forecolor As Color)
