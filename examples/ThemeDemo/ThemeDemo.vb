@@ -1,6 +1,4 @@
-''' <summary>
-''' An owner-drawn button that paints itself with one theme and tracks its state from the mouse.
-''' </summary>
+' An owner-drawn button painted by one theme, its state following the mouse.
 Public Class ThemeButton
     Inherits Control
     Private MakeTheme As Func(Of Rectangle, Object)
