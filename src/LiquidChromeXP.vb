@@ -36,6 +36,7 @@ Public Class LiquidChromeXP
                 R = New Rectangle(g.X, g.Y + g.Height / 2, g.Width, g.Height / 2)
         End Select
         o.Graphics.FillRectangle(b, R)
+        b.Dispose()
     End Sub
     Private Sub DrawBackground(ByVal b As PaintEventArgs, ByVal e As States)
         Dim BorderPen As New Pen(Color.FromArgb(186, 188, 186), 1)

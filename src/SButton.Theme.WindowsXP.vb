@@ -26,6 +26,7 @@ Public Class WindowsXP
             ' at (1,1). Where e * 2 exceeds a dimension, the size goes negative.
             .FillRectangle(b, e, e, g.Width - (e * 2), g.Height - (e * 2))
         End With
+        b.Dispose()
         Exit Sub
     End Sub
     Private Sub DrawBorder(ByVal b As PaintEventArgs, ByVal e As States)
@@ -141,15 +142,17 @@ Public Class MSNLoginButton
     ''' rounded face.
     ''' </summary>
     Private Sub DrawBorder(ByVal b As PaintEventArgs, ByVal e As States, ByVal g As Color)
+        Dim BorderPen As New Pen(g)
         With b.Graphics
             ' AntiAlias stays set on the shared Graphics for the rest of this paint.
             .SmoothingMode = SmoothingMode.AntiAlias
-            .DrawLine(New Pen(g), New Point(3, 0), New Point(rect.Width - 3, 0))
-            .DrawLine(New Pen(g), New Point(3, rect.Height - 1), New Point(rect.Width - 3, rect.Height - 1))
-            .DrawLine(New Pen(g), New Point(0, 3), New Point(0, rect.Height - 3))
-            .DrawLine(New Pen(g), New Point(rect.Width - 1, 3), New Point(rect.Width - 1, rect.Height - 3))
-            .DrawLine(New Pen(g), New Point(rect.Width - 1, 3), New Point(rect.Width - 1, rect.Height - 3))
+            .DrawLine(BorderPen, New Point(3, 0), New Point(rect.Width - 3, 0))
+            .DrawLine(BorderPen, New Point(3, rect.Height - 1), New Point(rect.Width - 3, rect.Height - 1))
+            .DrawLine(BorderPen, New Point(0, 3), New Point(0, rect.Height - 3))
+            .DrawLine(BorderPen, New Point(rect.Width - 1, 3), New Point(rect.Width - 1, rect.Height - 3))
+            .DrawLine(BorderPen, New Point(rect.Width - 1, 3), New Point(rect.Width - 1, rect.Height - 3))
         End With
+        BorderPen.Dispose()
         Exit Sub
     End Sub
     Private Sub DrawFacing(ByVal b As PaintEventArgs)
@@ -249,10 +252,10 @@ Public Class MSNLoginButton
         DrawBack(e)
         Select Case state
             Case States.Normal
-                ' Order matters here: the border goes first, the white facing covers the top,
-                ' and the bottom ellipse lands over the facing.
-                DrawBorder(e, States.Normal, back)
+                ' Order matters here: the white facing goes first, the border lies over its
+                ' edges, and the bottom ellipse lands over the facing.
                 DrawFacing(e)
+                DrawBorder(e, States.Normal, back)
                 DrawBottom(e)
             Case States.Over
                 DrawOver(e)

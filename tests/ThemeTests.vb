@@ -61,8 +61,11 @@ Public Class ThemeTests
     <Fact>
     Public Sub MSNLoginButtonBorderFollowsTheBackColourAndTheCaptionIsWhite()
         Dim t As New MSNLoginButton(Face)
-        ' The top edge is BlendColor(128, backcolor, Black): half of each channel.
-        AssertColor(Color.FromArgb(128, 0, 0), Paint(Sub(e) t.DrawTheme(e, States.Normal, False, Color.Red)), 60, 0)
+        ' The border, top, left and bottom, is BlendColor(128, backcolor, Black): half of each channel.
+        Dim normal = Paint(Sub(e) t.DrawTheme(e, States.Normal, False, Color.Red))
+        For Each p In {New Point(60, 0), New Point(0, 20), New Point(60, 39)}
+            AssertColor(Color.FromArgb(128, 0, 0), normal, p.X, p.Y)
+        Next
         Dim down = Paint(Sub(e) t.DrawTheme(e, States.Down, False, Color.FromArgb(0, 200, 100)))
         AssertColor(Color.FromArgb(0, 100, 50), down, 60, 0)
         Assert.True(Captioned(Color.White, Sub(e) t.DrawText(e, States.Down, "SButton", Caption)))
