@@ -18,7 +18,6 @@ Public Class WindowsXP
             .LineAlignment = StringAlignment.Center
             .Trimming = StringTrimming.EllipsisCharacter
         End With
-        Exit Sub
     End Sub
     Private Sub DrawBox(ByVal b As Brush, ByVal e As Integer, ByVal g As Rectangle, ByVal o As PaintEventArgs)
         With o.Graphics
@@ -27,7 +26,6 @@ Public Class WindowsXP
             .FillRectangle(b, e, e, g.Width - (e * 2), g.Height - (e * 2))
         End With
         b.Dispose()
-        Exit Sub
     End Sub
     Private Sub DrawBorder(ByVal b As PaintEventArgs, ByVal e As States)
         With b.Graphics
@@ -36,19 +34,16 @@ Public Class WindowsXP
             ' 0 to 29.
             .DrawRectangle(Pens.SteelBlue, New Rectangle(0, 0, rect.Width - 1, rect.Height - 1))
         End With
-        Exit Sub
     End Sub
     Private Sub DrawHeader(ByVal b As PaintEventArgs)
         DrawBox(New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, rect.Width, rect.Height), _
         Color.FromArgb(225, 239, 255), _
         Color.FromArgb(196, 224, 255), _
         LinearGradientMode.Vertical), 1, rect, b)
-        Exit Sub
     End Sub
     Private Sub DrawBottom(ByVal b As PaintEventArgs)
         DrawBox(New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, rect.Width, rect.Height), _
        Color.FromArgb(227, 243, 255), Color.FromArgb(138, 174, 239), Drawing2D.LinearGradientMode.Vertical), 2, rect, b)
-        Exit Sub
     End Sub
     Private Sub DrawOver(ByVal b As PaintEventArgs)
         DrawBox(New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, rect.Width, rect.Height), _
@@ -59,7 +54,6 @@ Public Class WindowsXP
         Color.FromArgb(255, 243, 173), _
         Color.FromArgb(255, 209, 76), _
         LinearGradientMode.Vertical), 2, rect, b)
-        Exit Sub
     End Sub
     Private Sub DrawDown(ByVal b As PaintEventArgs)
         DrawBox(New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, rect.Width, rect.Height), _
@@ -73,7 +67,6 @@ Public Class WindowsXP
             ' 4.
             .FillEllipse(Brushes.White, New Rectangle(rect.Width - 17, 3, 13, 13))
         End With
-        Exit Sub
     End Sub
     Private Sub DrawBack(ByVal b As PaintEventArgs)
         DrawBox(New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, rect.Width, rect.Height), _
@@ -82,7 +75,6 @@ Public Class WindowsXP
         Color.FromArgb(193, 219, 255), _
         Color.FromArgb(191, 217, 255), _
         LinearGradientMode.Vertical), 2, rect, b)
-        Exit Sub
     End Sub
     ''' <summary>
     ''' DrawBack always paints first, and each state paints over it. Focus adds only the border,
@@ -107,7 +99,6 @@ Public Class WindowsXP
             Case Else
 
         End Select
-        Exit Sub
     End Sub
     ''' <summary>
     ''' The caption is centred both ways in the whole face and trimmed with an ellipsis when it
@@ -120,7 +111,6 @@ Public Class WindowsXP
             New Rectangle(0, 0, rect.Width, rect.Height), _
             TextSF)
         End With
-        Exit Sub
     End Sub
 End Class
 Public Class MSNLoginButton
@@ -135,7 +125,6 @@ Public Class MSNLoginButton
             .LineAlignment = StringAlignment.Center
             .Trimming = StringTrimming.EllipsisCharacter
         End With
-        Exit Sub
     End Sub
     ''' <summary>
     ''' Each edge stops 3 pixels short of the corners, so the corners stay open around the
@@ -153,14 +142,12 @@ Public Class MSNLoginButton
             .DrawLine(BorderPen, New Point(rect.Width - 1, 3), New Point(rect.Width - 1, rect.Height - 3))
         End With
         BorderPen.Dispose()
-        Exit Sub
     End Sub
     Private Sub DrawFacing(ByVal b As PaintEventArgs)
         With b.Graphics
             .SmoothingMode = SmoothingMode.AntiAlias
             .FillRectangle(Brushes.White, New Rectangle(-1, 3, rect.Width - 1, rect.Height - 3))
         End With
-        Exit Sub
     End Sub
     ''' <summary>
     ''' Four stacked ellipses, each inset further than the one before, with later fills covering
@@ -197,7 +184,6 @@ Public Class MSNLoginButton
            LinearGradientMode.Vertical), _
                New Rectangle(4, 4, rect.Width - 9, rect.Height - 9))
         End With
-        Exit Sub
     End Sub
     ''' <summary>
     ''' Repeats the first two DrawBack layers, then ends on a gray-to-black third layer with no
@@ -225,12 +211,10 @@ Public Class MSNLoginButton
             LinearGradientMode.Vertical), _
                 New Rectangle(3, 3, rect.Width - 7, rect.Height - 7))
         End With
-        Exit Sub
     End Sub
     Private Sub DrawDown(ByVal b As PaintEventArgs)
         With b.Graphics
         End With
-        Exit Sub
     End Sub
     Private Sub DrawBottom(ByVal b As PaintEventArgs)
         With b.Graphics
@@ -242,7 +226,6 @@ Public Class MSNLoginButton
             LinearGradientMode.Vertical), _
                 New Rectangle(2, 2, rect.Width - 4, rect.Height - 4))
         End With
-        Exit Sub
     End Sub
     Public Sub DrawTheme(ByVal e As PaintEventArgs, ByVal state As States, ByVal textfx As Boolean, ByVal backcolor As Color)
         Dim back As Color
@@ -267,8 +250,6 @@ Public Class MSNLoginButton
 
 
         End Select
-
-        Exit Sub
     End Sub
     ''' <summary>
     ''' The caption is always white, whatever the state or back colour.
@@ -277,6 +258,5 @@ Public Class MSNLoginButton
         With e.Graphics
             .DrawString(text, font, Brushes.White, New Rectangle(0, 0, rect.Width, rect.Height), TextSF)
         End With
-        Exit Function
     End Function
 End Class
