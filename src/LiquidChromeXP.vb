@@ -18,24 +18,24 @@ Public Class LiquidChromeXP
     Private DontAnimate As Boolean
     Private BaseRect As Rectangle
     ''' <summary>
-    ''' Fills the top half (e = 1) or the bottom half (e = 2) of g with b. Any other e leaves R as
-    ''' an empty rectangle. The brush keeps its own geometry, so g only decides which pixels get
-    ''' painted.
+    ''' Fills the top half (half = 1) or the bottom half (half = 2) of bounds with b. Any other half
+    ''' leaves R as an empty rectangle. The brush keeps its own geometry, so bounds only decides
+    ''' which pixels get painted.
     ''' </summary>
-    Private Sub DrawVGradient(ByVal b As Brush, ByVal e As Integer, ByVal g As Rectangle, ByVal o As PaintEventArgs)
+    Private Sub DrawVGradient(ByVal b As Brush, ByVal half As Integer, ByVal bounds As Rectangle, ByVal e As PaintEventArgs)
         Dim R As Rectangle
-        Select Case e
+        Select Case half
             Case 1
                 ' Top
-                R = New Rectangle(g.X, g.Y, g.Width, g.Height / 2)
+                R = New Rectangle(bounds.X, bounds.Y, bounds.Width, bounds.Height / 2)
             ' Height / 2 is a Double that is rounded to even when stored. With Y = 0 and Height
             ' 25, the top half is 12 rows and the bottom half starts at 12, since 12.5 rounds to
             ' 12.
             Case 2
                 ' Down
-                R = New Rectangle(g.X, g.Y + g.Height / 2, g.Width, g.Height / 2)
+                R = New Rectangle(bounds.X, bounds.Y + bounds.Height / 2, bounds.Width, bounds.Height / 2)
         End Select
-        o.Graphics.FillRectangle(b, R)
+        e.Graphics.FillRectangle(b, R)
         b.Dispose()
     End Sub
     Private Sub DrawBackground(ByVal b As PaintEventArgs, ByVal e As States)

@@ -19,11 +19,11 @@ Public Class WindowsXP
             .Trimming = StringTrimming.EllipsisCharacter
         End With
     End Sub
-    Private Sub DrawBox(ByVal b As Brush, ByVal e As Integer, ByVal g As Rectangle, ByVal o As PaintEventArgs)
-        With o.Graphics
-            ' Insets the fill by e pixels on every side, so e = 1 on a 100x30 face fills 98x28
-            ' at (1,1). Where e * 2 exceeds a dimension, the size goes negative.
-            .FillRectangle(b, e, e, g.Width - (e * 2), g.Height - (e * 2))
+    Private Sub DrawBox(ByVal b As Brush, ByVal inset As Integer, ByVal bounds As Rectangle, ByVal e As PaintEventArgs)
+        With e.Graphics
+            ' Insets the fill by inset pixels on every side, so inset = 1 on a 100x30 face fills
+            ' 98x28 at (1,1). Where inset * 2 exceeds a dimension, the size goes negative.
+            .FillRectangle(b, inset, inset, bounds.Width - (inset * 2), bounds.Height - (inset * 2))
         End With
         b.Dispose()
     End Sub

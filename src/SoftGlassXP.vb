@@ -18,21 +18,21 @@ Public Class SoftGlassXP
     Private DontAnimate As Boolean
 
     ''' <summary>
-    ''' The bottom-half start g.Y + g.Height / 2 is rounded as a whole. With g.Y = Height - 15 and
-    ''' g.Height 15, Height 40 gives 32.5, which becomes 32, while Height 41 gives 33.5, which
-    ''' becomes 34.
+    ''' The bottom-half start bounds.Y + bounds.Height / 2 is rounded as a whole. With bounds.Y =
+    ''' Height - 15 and bounds.Height 15, Height 40 gives 32.5, which becomes 32, while Height 41
+    ''' gives 33.5, which becomes 34.
     ''' </summary>
-    Private Sub DrawVGradient(ByVal b As Brush, ByVal e As Integer, ByVal g As Rectangle, ByVal o As PaintEventArgs)
+    Private Sub DrawVGradient(ByVal b As Brush, ByVal half As Integer, ByVal bounds As Rectangle, ByVal e As PaintEventArgs)
         Dim R As Rectangle
-        Select Case e
+        Select Case half
             Case 1
                 ' Top
-                R = New Rectangle(g.X, g.Y, g.Width, g.Height / 2)
+                R = New Rectangle(bounds.X, bounds.Y, bounds.Width, bounds.Height / 2)
             Case 2
                 ' Down
-                R = New Rectangle(g.X, g.Y + g.Height / 2, g.Width, g.Height / 2)
+                R = New Rectangle(bounds.X, bounds.Y + bounds.Height / 2, bounds.Width, bounds.Height / 2)
         End Select
-        o.Graphics.FillRectangle(b, R)
+        e.Graphics.FillRectangle(b, R)
         b.Dispose()
     End Sub
     Private Sub DrawBackground(ByVal b As PaintEventArgs, ByVal e As States)
