@@ -168,8 +168,8 @@ Public Class LiquidChromeXP
     Public Function DrawText(ByVal e As PaintEventArgs, ByVal s As States, ByVal text As String, ByVal font As Font, ByVal forecolor As Color) As Object
         ' The caption is drawn four times: dark one pixel down-right, light one pixel up-left,
         ' dark centred, and then forecolor on top. Only the last two trim with an ellipsis.
-        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), New Rectangle(CInt(BaseRect.X) + 1, CInt(BaseRect.Y) + 1, BaseRect.Width, BaseRect.Height + 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
-        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(200, 200, 200)), New Rectangle(CInt(BaseRect.X) - 1, CInt(BaseRect.Y) - 1, BaseRect.Width, BaseRect.Height - 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), New Rectangle(BaseRect.X + 1, BaseRect.Y + 1, BaseRect.Width, BaseRect.Height + 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(200, 200, 200)), New Rectangle(BaseRect.X - 1, BaseRect.Y - 1, BaseRect.Width, BaseRect.Height - 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
         e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), BaseRect, New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center, .Trimming = StringTrimming.EllipsisCharacter})
         e.Graphics.DrawString(text, font, New SolidBrush(forecolor), BaseRect, New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center, .Trimming = StringTrimming.EllipsisCharacter})
 

@@ -339,23 +339,22 @@ Public Class SoftGlassXP
         ' Sized from Width, not Height. With Width 70, the ellipse top is at 20 and it is 68 tall.
         BlurPath.AddEllipse(4, CSng(BaseRect.Width / 3.5), BaseRect.Width - 3, BaseRect.Width - 2)
 
-        Dim e As Region
-        e = New Region(BlurPath)
+        Dim BlurRegion As New Region(BlurPath)
 
-        Dim MouseWheelInList As Integer()
+        Dim Passes As Integer()
 
         ' ReDim Preserve on an unset array creates 13 elements, 0 to 12.
-        ReDim Preserve MouseWheelInList(12)
+        ReDim Preserve Passes(12)
 
         For i = 0 To 12
-            MouseWheelInList(i) = i
+            Passes(i) = i
         Next
 
         ' Thirteen passes of white at alpha 1. Each pass blends in about 1/255 of white, so the
         ' total lightening is slight.
-        For Each Index In MouseWheelInList
+        For Each Index In Passes
             Application.DoEvents()
-            b.Graphics.FillRegion(New SolidBrush(Color.FromArgb(1, 255, 255, 255)), e)
+            b.Graphics.FillRegion(New SolidBrush(Color.FromArgb(1, 255, 255, 255)), BlurRegion)
         Next
     End Sub
     Public Sub DrawTheme(ByVal e As PaintEventArgs, ByVal state As States, ByVal tcolor As Color, ByVal TextFx As Boolean)
@@ -378,8 +377,8 @@ Public Class SoftGlassXP
     Public Sub DrawText(ByVal e As PaintEventArgs, ByVal s As States, ByVal text As String, ByVal font As Font, ByVal forecolor As Color)
         ' Both offset copies here use the same dark grey and are untrimmed. The forecolor pass is
         ' last, so it sits on top.
-        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), New Rectangle(CInt(BaseRect.X) + 1, CInt(BaseRect.Y) + 1, BaseRect.Width, BaseRect.Height + 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
-        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), New Rectangle(CInt(BaseRect.X) - 1, CInt(BaseRect.Y) - 1, BaseRect.Width, BaseRect.Height - 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), New Rectangle(BaseRect.X + 1, BaseRect.Y + 1, BaseRect.Width, BaseRect.Height + 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+        e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), New Rectangle(BaseRect.X - 1, BaseRect.Y - 1, BaseRect.Width, BaseRect.Height - 1), New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
         e.Graphics.DrawString(text, font, New SolidBrush(Color.FromArgb(100, 100, 100)), BaseRect, New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center, .Trimming = StringTrimming.EllipsisCharacter})
         e.Graphics.DrawString(text, font, New SolidBrush(forecolor), BaseRect, New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center, .Trimming = StringTrimming.EllipsisCharacter})
     End Sub
